@@ -105,33 +105,36 @@ Public Class Form1
         Try
             ' The API base address is read from VENTASCONFIG on every query.
             Dim url As String = funcion.ExecuteScalar("SELECT URL_API FROM VENTASCONFIG")
-            Dim httpClient As New HttpClient()
-            Dim client As New Client(url, httpClient)
-            For Each fila As DataGridViewRow In dgpendientes.Rows
-                Dim lista As List(Of DE)
-                ' Upper-casing matches the stored values 'Factura', 'NotaCredito' and
-                ' 'NotaRemision'; any other type calls no endpoint.
-                If fila.Cells("TIPOMOVIMIENTO").Value.ToString.ToUpper = "FACTURA" Then
-                    Dim response = Await client.ConsultarFacturaAsync(fila.Cells("CODIGO").Value.ToString)
-                    lista = response.DE_List
+            Using httpClient As New HttpClient()
+                Dim client As New Client(url, httpClient)
+                For Each fila As DataGridViewRow In dgpendientes.Rows
+                    ' Only the rows ticked in the CONSULTAR column are queried.
+                    If Not CBool(fila.Cells("chk").Value) Then Continue For
+                    Dim lista As List(Of DE)
+                    ' Upper-casing matches the stored values 'Factura', 'NotaCredito' and
+                    ' 'NotaRemision'; any other type calls no endpoint.
+                    If fila.Cells("TIPOMOVIMIENTO").Value.ToString.ToUpper = "FACTURA" Then
+                        Dim response = Await client.ConsultarFacturaAsync(fila.Cells("CODIGO").Value.ToString)
+                        lista = response.DE_List
 
-                ElseIf fila.Cells("TIPOMOVIMIENTO").Value.ToString.ToUpper = "NOTACREDITO" Then
+                    ElseIf fila.Cells("TIPOMOVIMIENTO").Value.ToString.ToUpper = "NOTACREDITO" Then
 
-                    Dim response = Await client.ConsultarNotaCreditoAsync(fila.Cells("CODIGO").Value.ToString)
-                    lista = response.DE_List
-                ElseIf fila.Cells("TIPOMOVIMIENTO").Value.ToString.ToUpper = "NOTAREMISION" Then
-                    Dim response = Await client.ConsultarNotaRemisionAsync(fila.Cells("CODIGO").Value.ToString)
-                    lista = response.DE_List
-                End If
-            Next
+                        Dim response = Await client.ConsultarNotaCreditoAsync(fila.Cells("CODIGO").Value.ToString)
+                        lista = response.DE_List
+                    ElseIf fila.Cells("TIPOMOVIMIENTO").Value.ToString.ToUpper = "NOTAREMISION" Then
+                        Dim response = Await client.ConsultarNotaRemisionAsync(fila.Cells("CODIGO").Value.ToString)
+                        lista = response.DE_List
+                    End If
+                Next
+            End Using
 
         Catch ex As Exception
-
+            MessageBox.Show("Ocurrió un error al consultar los pendientes: " & ex.Message)
         End Try
 
     End Sub
 
     Private Sub btnconsultar_Click(sender As Object, e As EventArgs) Handles btnconsultar.Click
-        Task.Run(Async Sub() consultar())
+        consultar()
     End Sub
 End Class

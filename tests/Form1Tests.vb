@@ -74,22 +74,54 @@ Public Class Form1Tests
         End Using
     End Sub
 
-    <Fact>
-    Sub ConsultarLlamaLaRutaDelTipoDeCadaFila()
+    ''' <summary>marcadas: las filas a tildar, o "todas" por Marcar Todo.</summary>
+    <Theory>
+    <InlineData("todas", "GET /factura/T-1 GET /notacredito/T-3 GET /notaremision/T-4")>
+    <InlineData("0 1 3", "GET /factura/T-1 GET /notaremision/T-4")>
+    Sub ConsultarLlamaLaRutaDelTipoDeCadaFilaMarcada(marcadas As String, esperado As String)
         Dim puerto = PuertoLibre()
         Dim salida As New StringWriter
         Console.SetOut(TextWriter.Synchronized(salida))
         Using api = FeApi.FeApi.Iniciar(puerto), form = Abrir("http://127.0.0.1:" & puerto & "/")
+            If marcadas = "todas" Then
+                CType(form.Controls("btnmarcartodo"), Button).PerformClick()
+            Else
+                For Each i In marcadas.Split(" "c)
+                    GrillaDe(form).Rows(CInt(i)).Cells("chk").Value = True
+                Next
+            End If
+            Dim hilo As New HiloDelFormulario
+            SynchronizationContext.SetSynchronizationContext(hilo)
             CType(form.Controls("btnconsultar"), Button).PerformClick()
-            Dim esperado = "GET /factura/T-1 GET /notacredito/T-3 GET /notaremision/T-4"
-            Dim pedidos = ""
-            For i = 1 To 100
-                Threading.Thread.Sleep(100)
-                ' ClientTests puede correr a la vez con otros codigos: solo cuentan las filas T-n.
-                pedidos = String.Join(" ", salida.ToString.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries).Where(Function(l) l.Contains("/T-")))
-                If pedidos = esperado Then Exit For
-            Next
+            Assert.True(hilo.CorrerHastaQueTermine(), "Consultar no termino en el hilo del formulario")
+            ' ClientTests puede correr a la vez con otros codigos: solo cuentan las filas T-n.
+            Dim pedidos = String.Join(" ", salida.ToString.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries).Where(Function(l) l.Contains("/T-")))
             Assert.Equal(esperado, pedidos)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' El hilo del formulario, como en el programa: corre aqui lo que Consultar deja pendiente tras
+    ''' cada Await, hasta que Consultar termina (o 10 s sin nada que correr).
+    ''' </summary>
+    Private Class HiloDelFormulario
+        Inherits SynchronizationContext
+        Private ReadOnly pendientes As New Concurrent.BlockingCollection(Of Action)
+
+        Public Overrides Sub Post(d As SendOrPostCallback, state As Object)
+            pendientes.Add(Sub() d(state))
+        End Sub
+
+        Public Overrides Sub OperationCompleted()
+            pendientes.CompleteAdding()
+        End Sub
+
+        Function CorrerHastaQueTermine() As Boolean
+            Dim pendiente As Action = Nothing
+            While pendientes.TryTake(pendiente, 10000)
+                pendiente()
+            End While
+            Return pendientes.IsCompleted
+        End Function
+    End Class
 End Class
