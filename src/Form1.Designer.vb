@@ -28,7 +28,7 @@ Partial Class Form1
         Me.btnconsultar = New System.Windows.Forms.Button()
         Me.lbltotalcomprobantes = New System.Windows.Forms.Label()
         Me.cmbcomprobantes = New System.Windows.Forms.ComboBox()
-        Me.Button1 = New System.Windows.Forms.Button()
+        Me.btnrefrescar = New System.Windows.Forms.Button()
         CType(Me.dgpendientes, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -89,22 +89,22 @@ Partial Class Form1
         Me.cmbcomprobantes.Size = New System.Drawing.Size(329, 21)
         Me.cmbcomprobantes.TabIndex = 5
         '
-        'Button1
+        'btnrefrescar
         '
-        Me.Button1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Button1.Location = New System.Drawing.Point(363, 49)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(103, 23)
-        Me.Button1.TabIndex = 6
-        Me.Button1.Text = "Refrescar"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.btnrefrescar.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.btnrefrescar.Location = New System.Drawing.Point(363, 49)
+        Me.btnrefrescar.Name = "btnrefrescar"
+        Me.btnrefrescar.Size = New System.Drawing.Size(103, 23)
+        Me.btnrefrescar.TabIndex = 6
+        Me.btnrefrescar.Text = "Refrescar"
+        Me.btnrefrescar.UseVisualStyleBackColor = True
         '
         'Form1
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(713, 401)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.btnrefrescar)
         Me.Controls.Add(Me.cmbcomprobantes)
         Me.Controls.Add(Me.lbltotalcomprobantes)
         Me.Controls.Add(Me.btnconsultar)
@@ -125,5 +125,5 @@ Partial Class Form1
     Friend WithEvents btnconsultar As Button
     Friend WithEvents lbltotalcomprobantes As Label
     Friend WithEvents cmbcomprobantes As ComboBox
-    Friend WithEvents Button1 As Button
+    Friend WithEvents btnrefrescar As Button
 End Class

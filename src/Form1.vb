@@ -71,7 +71,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+    Private Sub btnrefrescar_Click(sender As Object, e As EventArgs) Handles btnrefrescar.Click
         Dim tipocomprobantes As String = cmbcomprobantes.Text.ToUpper.Trim
         Dim condicion As String = ""
         ' Upper-casing lets the cases match the combo items as listed; an entry with no case, such

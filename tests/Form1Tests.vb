@@ -60,7 +60,7 @@ Public Class Form1Tests
     Sub RefrescarListaSoloElTipoElegido(tipo As String, esperados As String)
         Using form = Abrir()
             form.Controls("cmbcomprobantes").Text = tipo
-            CType(form.Controls("Button1"), Button).PerformClick()
+            CType(form.Controls("btnrefrescar"), Button).PerformClick()
             Dim tipos = GrillaDe(form).Rows.Cast(Of DataGridViewRow).Select(Function(f) f.Cells("TIPOMOVIMIENTO").Value.ToString)
             Assert.Equal(esperados, String.Join(" ", tipos))
         End Using
