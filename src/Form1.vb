@@ -28,7 +28,7 @@ Public Class Form1
     ''' <summary>
     ''' The argument is either empty or a whole " WHERE ..." fragment including its leading space.
     ''' </summary>
-    Sub recuperarVentasSinVentasDe(tipocomprobante As String)
+    Sub recuperarVentasSinVentasDe(condicion As String)
         Try
             ' Columns are cleared first so each refresh rebuilds a single checkbox column.
             dgpendientes.Columns.Clear()
@@ -45,7 +45,7 @@ Public Class Form1
             ' columns.
             dgpendientes.Columns.Add(chk)
 
-            dgpendientes.DataSource = funcion.recuperarPendientes(tipocomprobante)
+            dgpendientes.DataSource = funcion.recuperarPendientes(condicion)
             dgpendientes.MultiSelect = False
             dgpendientes.SelectionMode = DataGridViewSelectionMode.FullRowSelect  '  SELECCIONAMOS TODA LA FILA DGV SELECCIONADA
 
