@@ -2,7 +2,6 @@ Imports System.Windows.Forms
 Imports System.Drawing
 Imports FE
 Imports System.Net.Http
-Imports System.Threading.Tasks
 Public Class Form1
     Public funcion As Funcion.Funcion
 
